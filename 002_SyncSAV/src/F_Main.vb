@@ -550,8 +550,8 @@ Public Class F_Main
             shortCutObj.Save()
 
             'オブジェクトを解放
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shortCutObj)
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shellObj)
+            If System.Runtime.InteropServices.Marshal.IsComObject(shortCutObj) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shortCutObj)
+            If System.Runtime.InteropServices.Marshal.IsComObject(shellObj) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shellObj)
 
         Catch ex As Exception
             Dim Err As String = "Error112"
@@ -1974,6 +1974,8 @@ Public Class F_Main
             oAES.Mode = System.Security.Cryptography.CipherMode.CBC
             oAES.Padding = System.Security.Cryptography.PaddingMode.PKCS7
             Dim src() As Byte = System.Convert.FromBase64String(text)
+            ' 未登録のライセンス（空文字）は空文字のまま（Monoは空データの復号で例外を出す）
+            If src.Length = 0 Then Return ""
             ' 復号化する
             Using decryptor As ICryptoTransform = oAES.CreateDecryptor()
                 Dim dest() As Byte = decryptor.TransformFinalBlock(src, 0, src.Length)
