@@ -1,0 +1,23 @@
+#!/usr/bin/env bash
+# Builds both programs, their stand-ins and the tests; "bash build.sh test" then runs the tests.
+# Installs what a new machine lacks from Debian's packages first.
+set -euo pipefail
+cd "$(dirname "$0")"
+
+need=""
+for pkg in mono-complete xvfb xauth libgdiplus fonts-ipafont-gothic gcc; do
+    dpkg -s "$pkg" >/dev/null 2>&1 || need="$need $pkg"
+done
+if [ -n "$need" ]; then
+    sudo=""; [ "$(id -u)" -eq 0 ] || sudo=sudo
+    $sudo apt-get update -qq </dev/null
+    DEBIAN_FRONTEND=noninteractive $sudo apt-get install -y -qq $need </dev/null
+fi
+
+dotnet build tests/Tests.vbproj -nologo -v q
+
+if [ "${1:-}" = test ]; then
+    packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+    cd tests/bin/Debug/net48
+    MONO_IOMAP=all xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" Tests.exe -noshadow </dev/null
+fi

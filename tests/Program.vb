@@ -1,0 +1,33 @@
+''' <summary>
+''' Child processes for the jobs that end the process with End: "convert-cancel" clicks the
+''' converter's Cancel once its window is shown; "main" starts F_Main in the folder given and prints
+''' each message box it answers.
+''' </summary>
+Module Program
+    Sub Main(ByVal vvArgs() As String)
+        Dim vvTimer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler vvTimer.Tick, Sub()
+                                     For Each vvForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         If vvForm.GetType().Name = "MessageBoxForm" AndAlso vvForm.Visible Then
+                                             Console.WriteLine(GetField(vvForm, "msgbox_text"))
+                                             vvForm.DialogResult = DialogResult.OK
+                                         End If
+                                     Next
+                                 End Sub
+        vvTimer.Start()
+        Select Case vvArgs(0)
+            Case "convert-cancel"
+                Dim vvForm As New SyncSAVConvert.Form1()
+                AddHandler vvForm.Shown, Sub()
+                                             Console.WriteLine("shown")
+                                             CType(Member(vvForm, "BtnCancel"), Button).PerformClick()
+                                         End Sub
+                Application.Run(vvForm)
+            Case "main"
+                Dim vvForm As Object = MainForm()
+                vvForm.pAppPath = vvArgs(1)
+                Application.Run(vvForm)
+        End Select
+        Console.WriteLine("returned")
+    End Sub
+End Module

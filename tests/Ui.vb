@@ -1,0 +1,125 @@
+Imports System.Reflection
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs every form of the tests on one UI thread, as the programs run on theirs, and answers the
+''' modal windows that open: message boxes from the Answers queue (OK when it is empty), other
+''' dialogs with the actions in the Dialogs queue. Messages records each message box's text.
+''' </summary>
+Public Module Ui
+    Public ReadOnly Answers As New Queue(Of DialogResult)
+    Public ReadOnly Dialogs As New Queue(Of Action(Of Form))
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly m_Handled As New HashSet(Of Form)
+    Private m_Invoker As Control
+    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+
+    ''' <summary>Runs the action on the UI thread after clearing the queues and the messages.</summary>
+    Public Sub Run(ByVal action As Action)
+        If m_Invoker Is Nothing Then Start()
+        Answers.Clear() : Dialogs.Clear() : Messages.Clear()
+        Dim vvError As ExceptionDispatchInfo = Nothing
+        m_Invoker.Invoke(Sub()
+                             Try
+                                 action()
+                             Catch ex As Exception
+                                 vvError = ExceptionDispatchInfo.Capture(If(TypeOf ex Is TargetInvocationException, ex.InnerException, ex))
+                             End Try
+                         End Sub)
+        If vvError IsNot Nothing Then vvError.Throw()
+    End Sub
+
+    Private Sub Start()
+        ' The runner's domain names its folder without the trailing separator that a started
+        ' program's BaseDirectory has, and the programs join file names straight onto it.
+        Dim vvSetup As AppDomainSetup = GetType(AppDomain).GetProperty("SetupInformationNoCopy", Flags).GetValue(AppDomain.CurrentDomain)
+        If Not vvSetup.ApplicationBase.EndsWith("/") Then vvSetup.ApplicationBase &= "/"
+        Dim vvReady As New ManualResetEvent(False)
+        Dim vvThread As New Thread(Sub()
+                                       m_Invoker = New Control()
+                                       m_Invoker.CreateControl()
+                                       Dim vvTimer As New Windows.Forms.Timer With {.Interval = 100}
+                                       AddHandler vvTimer.Tick, AddressOf Tick
+                                       vvTimer.Start()
+                                       vvReady.Set()
+                                       Application.Run()
+                                   End Sub) With {.IsBackground = True}
+        vvThread.SetApartmentState(ApartmentState.STA)
+        vvThread.Start()
+        vvReady.WaitOne()
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each vvForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not vvForm.Visible OrElse Not vvForm.Modal Then
+                m_Handled.Remove(vvForm)
+            ElseIf m_Handled.Add(vvForm) Then
+                If vvForm.GetType().Name = "MessageBoxForm" Then
+                    Messages.Add(GetField(vvForm, "msgbox_text"))
+                    vvForm.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                ElseIf Dialogs.Count > 0 Then
+                    vvForm.BeginInvoke(Dialogs.Dequeue(), vvForm)
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Picks a folder in the folder dialog that is open.</summary>
+    Public Function PickFolder(ByVal vvPath As String) As Action(Of Form)
+        Return Sub(vvForm As Form)
+                   SetField(GetField(vvForm, "owner"), "selectedPath", vvPath)
+                   vvForm.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
+    Public Function GetField(ByVal vvObj As Object, ByVal vvName As String) As Object
+        Dim vvType As Type = vvObj.GetType()
+        Do Until vvType.GetField(vvName, Flags) IsNot Nothing
+            vvType = vvType.BaseType
+        Loop
+        Return vvType.GetField(vvName, Flags).GetValue(vvObj)
+    End Function
+
+    Public Sub SetField(ByVal vvObj As Object, ByVal vvName As String, ByVal vvValue As Object)
+        Dim vvType As Type = vvObj.GetType()
+        Do Until vvType.GetField(vvName, Flags) IsNot Nothing
+            vvType = vvType.BaseType
+        Loop
+        vvType.GetField(vvName, Flags).SetValue(vvObj, vvValue)
+    End Sub
+
+    ''' <summary>Calls a member of the program's own code, private ones included.</summary>
+    Public Function CallMember(ByVal vvObj As Object, ByVal vvName As String, ParamArray vvArgs() As Object) As Object
+        Return vvObj.GetType().InvokeMember(vvName, Flags Or BindingFlags.InvokeMethod, Nothing, vvObj, vvArgs)
+    End Function
+
+    ''' <summary>Reads a property or field of the program's own code, private ones included.</summary>
+    Public Function Member(ByVal vvObj As Object, ByVal vvName As String) As Object
+        Dim vvProp As PropertyInfo = vvObj.GetType().GetProperty(vvName, Flags)
+        If vvProp IsNot Nothing Then Return vvProp.GetValue(vvObj)
+        Return GetField(vvObj, vvName)
+    End Function
+
+    ''' <summary>SyncSAV's F_Main as the program holds it: the default instance that its dialogs use.</summary>
+    Public Function MainForm() As Object
+        Dim vvForms As Object = GetType(SyncSAV.F_Main).Assembly.GetType("SyncSAV.My.MyProject").GetProperty("Forms", Flags).GetValue(Nothing)
+        Return vvForms.GetType().GetProperty("F_Main").GetValue(vvForms)
+    End Function
+
+    ''' <summary>Starts this assembly's Program in a process of its own.</summary>
+    Public Function StartChild(ParamArray vvArgs() As String) As Process
+        Dim vvInfo As New ProcessStartInfo("mono", """" & GetType(Ui).Assembly.Location & """ " & String.Join(" ", vvArgs)) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Return Process.Start(vvInfo)
+    End Function
+
+    ''' <summary>A new empty folder under the system's temp folder.</summary>
+    Public Function NewFolder() As String
+        Dim vvPath As String = Path.Combine(Path.GetTempPath(), "syncsav-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(vvPath)
+        Return vvPath
+    End Function
+End Module
