@@ -16,6 +16,13 @@ fi
 
 dotnet build tests/Tests.vbproj -nologo -v q
 
+# Mono names every other Mono process after its own binary, so SyncSAV's check for a copy already
+# running finds none; a copy of the binary named after the program gives it a process name of its
+# own, as SyncSAV.exe has on Windows. The tests start their child processes the same way.
+mono_bin=$(readlink -f "$(command -v mono)")
+cp "$mono_bin" 002_SyncSAV/src/bin/Debug/net48/SyncSAV
+cp "$mono_bin" tests/bin/Debug/net48/Tests
+
 if [ "${1:-}" = test ]; then
     packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
     cd tests/bin/Debug/net48

@@ -4,13 +4,14 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 case "${1:-}" in
-    convert) exe=001_SyncSAVConvert/src/bin/Debug/net48/SyncSAVConvert.exe ;;
-    syncsav) exe=002_SyncSAV/src/bin/Debug/net48/SyncSAV.exe ;;
+    convert) run=(mono 001_SyncSAVConvert/src/bin/Debug/net48/SyncSAVConvert.exe) ;;
+    # SyncSAV runs under the copy of Mono named after it that build.sh made (see there).
+    syncsav) run=(002_SyncSAV/src/bin/Debug/net48/SyncSAV 002_SyncSAV/src/bin/Debug/net48/SyncSAV.exe) ;;
     *) echo "usage: bash run.sh convert | syncsav [title]" >&2; exit 2 ;;
 esac
 shift
 export MONO_IOMAP=all
 if [ -n "${DISPLAY:-}" ]; then
-    exec mono "$exe" "$@"
+    exec "${run[@]}" "$@"
 fi
-exec xvfb-run -a mono "$exe" "$@"
+exec xvfb-run -a "${run[@]}" "$@"

@@ -26,6 +26,7 @@ Module Program
             Case "main"
                 Dim vvForm As Object = MainForm()
                 vvForm.pAppPath = vvArgs(1)
+                AddHandler CType(vvForm, Form).Shown, Sub() Console.WriteLine("shown")
                 Application.Run(vvForm)
         End Select
         Console.WriteLine("returned")

@@ -17,19 +17,25 @@ Public Module Ui
     Private m_Invoker As Control
     Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
 
-    ''' <summary>Runs the action on the UI thread after clearing the queues and the messages.</summary>
+    ''' <summary>Runs the action on the UI thread after clearing the queues and the messages; a
+    ''' failure in it or in a dialog's action is thrown here, and so is a minute without an end.</summary>
     Public Sub Run(ByVal action As Action)
         If m_Invoker Is Nothing Then Start()
         Answers.Clear() : Dialogs.Clear() : Messages.Clear()
-        Dim vvError As ExceptionDispatchInfo = Nothing
-        m_Invoker.Invoke(Sub()
-                             Try
-                                 action()
-                             Catch ex As Exception
-                                 vvError = ExceptionDispatchInfo.Capture(If(TypeOf ex Is TargetInvocationException, ex.InnerException, ex))
-                             End Try
-                         End Sub)
-        If vvError IsNot Nothing Then vvError.Throw()
+        m_Error = Nothing
+        Dim vvDone As IAsyncResult = m_Invoker.BeginInvoke(Sub() Guard(action))
+        If Not vvDone.AsyncWaitHandle.WaitOne(60000) Then Throw New TimeoutException("UI thread")
+        If m_Error IsNot Nothing Then m_Error.Throw()
+    End Sub
+
+    Private m_Error As ExceptionDispatchInfo
+
+    Private Sub Guard(ByVal action As Action)
+        Try
+            action()
+        Catch ex As Exception
+            If m_Error Is Nothing Then m_Error = ExceptionDispatchInfo.Capture(If(TypeOf ex Is TargetInvocationException, ex.InnerException, ex))
+        End Try
     End Sub
 
     Private Sub Start()
@@ -57,11 +63,17 @@ Public Module Ui
             If Not vvForm.Visible OrElse Not vvForm.Modal Then
                 m_Handled.Remove(vvForm)
             ElseIf m_Handled.Add(vvForm) Then
+                AddHandler vvForm.VisibleChanged, Sub() If Not vvForm.Visible Then m_Handled.Remove(vvForm)
                 If vvForm.GetType().Name = "MessageBoxForm" Then
                     Messages.Add(GetField(vvForm, "msgbox_text"))
                     vvForm.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
                 ElseIf Dialogs.Count > 0 Then
-                    vvForm.BeginInvoke(Dialogs.Dequeue(), vvForm)
+                    Dim vvAction As Action(Of Form) = Dialogs.Dequeue()
+                    vvForm.BeginInvoke(New Action(Sub()
+                                                      Guard(Sub() vvAction(vvForm))
+                                                      ' A dialog that its action left open is closed, so the test goes on.
+                                                      If m_Error IsNot Nothing AndAlso vvForm.Visible Then vvForm.DialogResult = DialogResult.Cancel
+                                                  End Sub))
                 End If
             End If
         Next
@@ -96,6 +108,11 @@ Public Module Ui
         Return vvObj.GetType().InvokeMember(vvName, Flags Or BindingFlags.InvokeMethod, Nothing, vvObj, vvArgs)
     End Function
 
+    ''' <summary>Clicks a button of a form.</summary>
+    Public Sub Press(ByVal vvForm As Object, ByVal vvButton As String)
+        CType(Member(vvForm, vvButton), Button).PerformClick()
+    End Sub
+
     ''' <summary>Reads a property or field of the program's own code, private ones included.</summary>
     Public Function Member(ByVal vvObj As Object, ByVal vvName As String) As Object
         Dim vvProp As PropertyInfo = vvObj.GetType().GetProperty(vvName, Flags)
@@ -109,9 +126,10 @@ Public Module Ui
         Return vvForms.GetType().GetProperty("F_Main").GetValue(vvForms)
     End Function
 
-    ''' <summary>Starts this assembly's Program in a process of its own.</summary>
+    ''' <summary>Starts this assembly's Program in a process named Tests (see build.sh).</summary>
     Public Function StartChild(ParamArray vvArgs() As String) As Process
-        Dim vvInfo As New ProcessStartInfo("mono", """" & GetType(Ui).Assembly.Location & """ " & String.Join(" ", vvArgs)) With {
+        Dim vvExe As String = GetType(Ui).Assembly.Location
+        Dim vvInfo As New ProcessStartInfo(Path.ChangeExtension(vvExe, Nothing), """" & vvExe & """ " & String.Join(" ", vvArgs)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         Return Process.Start(vvInfo)
     End Function

@@ -169,6 +169,8 @@ Public Class F_Main
             If Val(SyncSAVConf.LocationX) <> 0 And Val(SyncSAVConf.LocationY) <> 0 Then
                 If Val(SyncSAVConf.LocationX) > 0 And Val(SyncSAVConf.LocationY) > 0 Then
                     Me.Location = New Point(SyncSAVConf.LocationX, SyncSAVConf.LocationY)
+                    '表示時の中央寄せで位置が上書きされないように（Monoは読込後に位置を決める）
+                    Me.StartPosition = FormStartPosition.Manual
                 End If
             End If
             'タイトル
