@@ -213,4 +213,58 @@ Public Class ConvertTests
         End Using
     End Sub
 
+    ''' <summary>Runs private steps of Form1 on data.db, outside any transaction.</summary>
+    Private Sub RunSteps(ParamArray vvSteps() As String)
+        sogDataBase.SetDatabasePath(m_Sync & "\data.db")
+        sogDataBase.OpenConnection()
+        For Each vvStep As String In vvSteps
+            Assert.True(CallMember(m_Form, vvStep), vvStep)
+        Next
+        sogDataBase.CloseConnection()
+    End Sub
+
+    <Fact>
+    Public Sub LicenceKeysMapOnlyTheThreeOldKeys()
+        Ui.Run(Sub()
+                   PickProgram(m_Prog)
+                   For Each vvKey As String In {"1", "3", "9"}
+                       File.Delete(Path.Combine(m_Sync, "data.db"))
+                       m_Form.SyncSAVConf.Licence = "<OLD_LICENCE_KEY_" & vvKey & ">"
+                       RunSteps("DataCreate")
+                       Assert.Equal({If(vvKey = "9", "", "<NEW_LICENCE_KEY_" & vvKey & ">")}, Query("SELECT par_01 FROM sysset WHERE itemnm='licence'"))
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlayDatesAndTimesBecomeNumbers()
+        Directory.CreateDirectory(Path.Combine(m_Sync, "GameC"))
+        Directory.CreateDirectory(Path.Combine(m_Sync, "GameD"))
+        WriteSyncXml("GameC", "", "01:00:00")
+        WriteSyncXml("GameD", "2026/11/01 09:08:07", "bad")
+        Ui.Run(Sub()
+                   PickProgram(m_Prog)
+                   RunSteps("DataCreate", "DataInsert_game")
+                   Assert.Equal({"GameA|20261101|90807|20261202|111213|1020304", "GameB|0|0|0|0|0", "GameC|0|0|20261202|111213|0", "GameD|20261101|90807|20261202|111213|0"},
+                                Query("SELECT title, first_date, first_time, last_date, last_time, total_time FROM games ORDER BY title"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RenameQueueRunsSubfoldersBeforeTheirParents()
+        Ui.Run(Sub()
+                   PickProgram(m_Prog)
+                   RunSteps("DataCreate", "DataInsert_game")
+                   Dim vvQueue As List(Of String) = CType(m_Form.m_FileData, Array).Cast(Of Object).Select(
+                       Function(d) CStr(d.KB & " " & If(d.PATH, "").Replace(m_Sync, "") & " " & d.ReNAME)).ToList()
+                   Dim vvIdA As String = Query("SELECT id FROM games WHERE title='GameA'").Single()
+                   Dim vvIdB As String = Query("SELECT id FROM games WHERE title='GameB'").Single()
+                   Assert.Equal({"0 /GameA\SyncSAV.xml ", "0 /GameA\SyncSAV.xml.bak ", "1 /GameA/SaveData SaveFolder", "1 /GameA " & vvIdA},
+                                vvQueue.Where(Function(q) q.Contains("/GameA")))
+                   Assert.Equal({"1 /GameB/onanism/Save SaveFolder", "1 /GameB/onanism work", "1 /GameB " & vvIdB},
+                                vvQueue.Where(Function(q) q.Contains("/GameB")))
+                   Assert.Equal("0  ", vvQueue.Last())
+               End Sub)
+    End Sub
+
 End Class
