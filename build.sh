@@ -23,6 +23,12 @@ mono_bin=$(readlink -f "$(command -v mono)")
 cp "$mono_bin" 002_SyncSAV/src/bin/Debug/net48/SyncSAV
 cp "$mono_bin" tests/bin/Debug/net48/Tests
 
+# Native stand-ins: user32.dll beside SyncSAV.exe (and beside the tests' copy of it), and a game.
+for dir in 002_SyncSAV/src/bin/Debug/net48 tests/bin/Debug/net48; do
+    gcc -shared -fPIC -o "$dir/libuser32.so" stubs/user32/user32.c
+done
+gcc -o stubs/game/game stubs/game/game.c
+
 if [ "${1:-}" = test ]; then
     packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
     cd tests/bin/Debug/net48

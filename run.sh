@@ -11,6 +11,8 @@ case "${1:-}" in
 esac
 shift
 export MONO_IOMAP=all
+# The stand-in for Windows' EXPLORER.EXE, which the folder menus start
+export PATH="$PWD/stubs/bin:$PATH"
 if [ -n "${DISPLAY:-}" ]; then
     exec "${run[@]}" "$@"
 fi

@@ -91,7 +91,7 @@ Public Class MainTests
                    Dialogs.Enqueue(Sub(vvSetting As Object)
                                        Member(vvSetting, "TextBox1").Text = "GameC"
                                        Member(vvSetting, "TextBox2").Text = "BrandC"
-                                       Member(vvSetting, "TextBox3").Text = Path.Combine(m_Local, "game.exe")
+                                       Member(vvSetting, "TextBox3").Text = m_Exe
                                        Member(vvSetting, "TextBox4").Text = Path.Combine(m_Local, "SaveData")
                                        Press(vvSetting, "Button4")
                                    End Sub)
@@ -109,7 +109,7 @@ Public Class MainTests
         Start()
         Ui.Run(Sub()
                    Dialogs.Enqueue(Sub(vvSetting As Object)
-                                       Member(vvSetting, "TextBox3").Text = Path.Combine(m_Local, "game.exe")
+                                       Member(vvSetting, "TextBox3").Text = m_Exe
                                        Press(vvSetting, "Button4")
                                        Member(vvSetting, "TextBox1").Text = "GameC"
                                        Member(vvSetting, "TextBox3").Text = Path.Combine(m_Local, "none.exe")
@@ -134,7 +134,7 @@ Public Class MainTests
                                    End Sub)
                    SelectRow("GameA")
                    ClickMenu("修正ToolStripMenuItem")
-                   Assert.Equal("GameA|" & Path.Combine(m_Local, "game.exe"), vvShown)
+                   Assert.Equal("GameA|" & m_Exe, vvShown)
                    Assert.Equal({"BrandX", "2026/12/01 10:00:00"}, {SavedGame("GameA").Element("Brand").Value, SavedGame("GameA").Element("UpDate").Value})
                    Assert.Equal({"BrandX", "2026/12/05 10:00:00"}, {SyncXml("GameA").Element("Brand").Value, SyncXml("GameA").Element("UpDate").Value})
                    Assert.Contains("GameA|BrandX|01時間30分|2026/12/05 10:00:00|2026/12/01 10:00:00", Rows())

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Child processes for the jobs that end the process with End: "convert-cancel" clicks the
-''' converter's Cancel once its window is shown; "main" starts F_Main in the folder given and prints
-''' each message box it answers.
+''' converter's Cancel once its window is shown; "main" starts F_Main in the folder given, prints
+''' each message box it answers and, when pairs of a title and a menu item follow, selects and
+''' clicks each, then closes.
 ''' </summary>
 Module Program
     Sub Main(ByVal vvArgs() As String)
@@ -26,7 +27,18 @@ Module Program
             Case "main"
                 Dim vvForm As Object = MainForm()
                 vvForm.pAppPath = vvArgs(1)
-                AddHandler CType(vvForm, Form).Shown, Sub() Console.WriteLine("shown")
+                AddHandler CType(vvForm, Form).Shown, Sub()
+                                                          Console.WriteLine("shown")
+                                                          If vvArgs.Length = 2 Then Exit Sub
+                                                          ' Pairs of a row's title ("-" for none) and a menu item to click, then close
+                                                          For i As Integer = 2 To vvArgs.Length - 2 Step 2
+                                                              For Each vvItem As ListViewItem In Member(vvForm, "ListView1").Items
+                                                                  vvItem.Selected = (vvItem.SubItems(1).Text = vvArgs(i))
+                                                              Next
+                                                              CType(Member(vvForm, vvArgs(i + 1)), ToolStripItem).PerformClick()
+                                                          Next
+                                                          vvForm.Close()
+                                                      End Sub
                 Application.Run(vvForm)
         End Select
         Console.WriteLine("returned")

@@ -9,6 +9,8 @@ Public MustInherit Class SyncSAVFixture
     Protected ReadOnly m_App As String = NewFolder() & "/"
     Protected ReadOnly m_Local As String = NewFolder()
     Protected ReadOnly m_Sync As String = Path.Combine(NewFolder(), "SyncSAV")
+    ''' <summary>The games' EXE, named for this test alone, as a running game is found by its name.</summary>
+    Protected ReadOnly m_Exe As String = Path.Combine(m_Local, "g" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".exe")
     Protected ReadOnly m_Config As XElement =
         <Config><SyncFolder><%= m_Sync %></SyncFolder><LocationX>120</LocationX><LocationY>80</LocationY>
             <SortColumn>1</SortColumn><SortOrder>0</SortOrder><UpdateChk>false</UpdateChk></Config>
@@ -17,7 +19,7 @@ Public MustInherit Class SyncSAVFixture
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(m_Local, "SaveData"))
-        File.WriteAllText(Path.Combine(m_Local, "game.exe"), "")
+        File.WriteAllText(m_Exe, "")
         File.WriteAllText(Path.Combine(m_Local, "SaveData", "s.dat"), "local")
         File.WriteAllText(Path.Combine(m_Local, "1.sav"), "local1")
         Directory.CreateDirectory(Path.Combine(m_Sync, "GameA", "SaveData"))
@@ -43,7 +45,7 @@ Public MustInherit Class SyncSAVFixture
             vvBitmap.Save(vvIcon, Drawing.Imaging.ImageFormat.Png)
         End Using
         m_Games.Add(<Game><Title><%= vvTitle %></Title><Brand><%= vvTitle.Replace("Game", "Brand") %></Brand><ESID>0</ESID>
-                        <EXE><%= If(vvExe, Path.Combine(m_Local, "game.exe")) %></EXE>
+                        <EXE><%= If(vvExe, m_Exe) %></EXE>
                         <SaveFolder><%= Path.Combine(m_Local, "SaveData") %></SaveFolder>
                         <SaveFile1><%= Path.Combine(m_Local, "1.sav") %></SaveFile1>
                         <UpDate><%= vvUpDate %></UpDate><Icon><%= Convert.ToBase64String(vvIcon.ToArray()) %></Icon></Game>)

@@ -131,7 +131,23 @@ Public Module Ui
         Dim vvExe As String = GetType(Ui).Assembly.Location
         Dim vvInfo As New ProcessStartInfo(Path.ChangeExtension(vvExe, Nothing), """" & vvExe & """ " & String.Join(" ", vvArgs)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
+        vvInfo.EnvironmentVariables("PATH") = RepoPath("stubs", "bin") & ":" & vvInfo.EnvironmentVariables("PATH")
         Return Process.Start(vvInfo)
+    End Function
+
+    ''' <summary>A path in the repository, from the tests' build folder.</summary>
+    Public Function RepoPath(ParamArray vvParts() As String) As String
+        Return Path.GetFullPath(Path.Combine({Path.GetDirectoryName(GetType(Ui).Assembly.Location), "..", "..", "..", ".."}.Concat(vvParts).ToArray()))
+    End Function
+
+    ''' <summary>Waits while the UI runs until the condition holds on the UI thread; the queues stay.</summary>
+    Public Function WaitFor(ByVal vvCondition As Func(Of Boolean), Optional ByVal vvSeconds As Integer = 20) As Boolean
+        Dim vvEnd As Date = Now.AddSeconds(vvSeconds)
+        Do
+            If CBool(m_Invoker.Invoke(vvCondition)) Then Return True
+            Thread.Sleep(100)
+        Loop While Now < vvEnd
+        Return False
     End Function
 
     ''' <summary>A new empty folder under the system's temp folder.</summary>
