@@ -8,6 +8,7 @@ need=""
 for pkg in mono-complete xvfb xauth libgdiplus fonts-ipafont-gothic gcc; do
     dpkg -s "$pkg" >/dev/null 2>&1 || need="$need $pkg"
 done
+command -v python3 >/dev/null || need="$need python3"
 if [ -n "$need" ]; then
     sudo=""; [ "$(id -u)" -eq 0 ] || sudo=sudo
     $sudo apt-get update -qq </dev/null
@@ -24,8 +25,12 @@ cp "$mono_bin" 002_SyncSAV/src/bin/Debug/net48/SyncSAV
 cp "$mono_bin" tests/bin/Debug/net48/Tests
 
 # Native stand-ins: user32.dll beside SyncSAV.exe (and beside the tests' copy of it), and a game.
+# esdata.db, the game database that SyncSAV ships, is made from its SQL in the same places.
 for dir in 002_SyncSAV/src/bin/Debug/net48 tests/bin/Debug/net48; do
     gcc -shared -fPIC -o "$dir/libuser32.so" stubs/user32/user32.c
+    rm -f "$dir/esdata.db"
+    python3 -c 'import sqlite3, sys; c = sqlite3.connect(sys.argv[2]); c.executescript(open(sys.argv[1], encoding="utf-8").read()); c.close()' \
+        002_SyncSAV/src/esdata.sql "$dir/esdata.db"
 done
 gcc -o stubs/game/game stubs/game/game.c
 

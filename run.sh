@@ -3,17 +3,26 @@
 # Under xvfb-run when there is no display.
 set -euo pipefail
 cd "$(dirname "$0")"
+out=002_SyncSAV/src/bin/Debug/net48
 case "${1:-}" in
     convert) run=(mono 001_SyncSAVConvert/src/bin/Debug/net48/SyncSAVConvert.exe) ;;
     # SyncSAV runs under the copy of Mono named after it that build.sh made (see there).
-    syncsav) run=(002_SyncSAV/src/bin/Debug/net48/SyncSAV 002_SyncSAV/src/bin/Debug/net48/SyncSAV.exe) ;;
+    syncsav) run=("$out/SyncSAV" "$out/SyncSAV.exe") ;;
     *) echo "usage: bash run.sh convert | syncsav [title]" >&2; exit 2 ;;
 esac
 shift
 export MONO_IOMAP=all
 # The stand-in for Windows' EXPLORER.EXE, which the folder menus start
 export PATH="$PWD/stubs/bin:$PATH"
-if [ -n "${DISPLAY:-}" ]; then
-    exec "${run[@]}" "$@"
+[ -n "${DISPLAY:-}" ] || run=(xvfb-run -a "${run[@]}")
+
+if [ "${run[-1]}" = "$out/SyncSAV.exe" ]; then
+    # The update site's stand-in on a free port of this machine; the program's own address reaches
+    # it through http_proxy, which Mono's WebClient honours.
+    port=$(python3 -c 'import socket; s = socket.socket(); s.bind(("127.0.0.1", 0)); print(s.getsockname()[1])')
+    python3 stubs/update-server/server.py "$port" >/dev/null 2>&1 &
+    server=$!
+    trap 'kill $server' EXIT
+    export http_proxy="http://127.0.0.1:$port/"
 fi
-exec xvfb-run -a "${run[@]}" "$@"
+"${run[@]}" "$@"

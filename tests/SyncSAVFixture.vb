@@ -62,7 +62,11 @@ Public MustInherit Class SyncSAVFixture
                End Sub)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        CloseMain()
+    End Sub
+
+    Protected Sub CloseMain()
         Ui.Run(Sub()
                    If m_Main IsNot Nothing AndAlso Not m_Main.IsDisposed Then
                        m_Main.Close()

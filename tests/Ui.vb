@@ -122,8 +122,13 @@ Public Module Ui
 
     ''' <summary>SyncSAV's F_Main as the program holds it: the default instance that its dialogs use.</summary>
     Public Function MainForm() As Object
+        Return DefaultForm("F_Main")
+    End Function
+
+    ''' <summary>The default instance of one of SyncSAV's forms (My.Forms).</summary>
+    Public Function DefaultForm(ByVal vvName As String) As Object
         Dim vvForms As Object = GetType(SyncSAV.F_Main).Assembly.GetType("SyncSAV.My.MyProject").GetProperty("Forms", Flags).GetValue(Nothing)
-        Return vvForms.GetType().GetProperty("F_Main").GetValue(vvForms)
+        Return vvForms.GetType().GetProperty(vvName).GetValue(vvForms)
     End Function
 
     ''' <summary>Starts this assembly's Program in a process named Tests (see build.sh).</summary>
