@@ -16,22 +16,22 @@ if [ -n "$need" ]; then
 fi
 
 dotnet build tests/Tests.vbproj -nologo -v q
+out=002_SyncSAV/src/bin/Debug/net48
 
 # Mono names every other Mono process after its own binary, so SyncSAV's check for a copy already
 # running finds none; a copy of the binary named after the program gives it a process name of its
 # own, as SyncSAV.exe has on Windows. The tests start their child processes the same way.
 mono_bin=$(readlink -f "$(command -v mono)")
-cp "$mono_bin" 002_SyncSAV/src/bin/Debug/net48/SyncSAV
+cp "$mono_bin" "$out/SyncSAV"
 cp "$mono_bin" tests/bin/Debug/net48/Tests
 
 # Native stand-ins: user32.dll beside SyncSAV.exe (and beside the tests' copy of it), and a game.
 # esdata.db, the game database that SyncSAV ships, is made from its SQL in the same places.
-for dir in 002_SyncSAV/src/bin/Debug/net48 tests/bin/Debug/net48; do
-    gcc -shared -fPIC -o "$dir/libuser32.so" stubs/user32/user32.c
-    rm -f "$dir/esdata.db"
-    python3 -c 'import sqlite3, sys; c = sqlite3.connect(sys.argv[2]); c.executescript(open(sys.argv[1], encoding="utf-8").read()); c.close()' \
-        002_SyncSAV/src/esdata.sql "$dir/esdata.db"
-done
+gcc -shared -fPIC -o "$out/libuser32.so" stubs/user32/user32.c
+rm -f "$out/esdata.db"
+python3 -c 'import sqlite3, sys; c = sqlite3.connect(sys.argv[2]); c.executescript(open(sys.argv[1], encoding="utf-8").read()); c.close()' \
+    002_SyncSAV/src/esdata.sql "$out/esdata.db"
+cp "$out/libuser32.so" "$out/esdata.db" tests/bin/Debug/net48/
 gcc -o stubs/game/game stubs/game/game.c
 
 if [ "${1:-}" = test ]; then

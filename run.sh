@@ -10,13 +10,14 @@ case "${1:-}" in
     syncsav) run=("$out/SyncSAV" "$out/SyncSAV.exe") ;;
     *) echo "usage: bash run.sh convert | syncsav [title]" >&2; exit 2 ;;
 esac
+program=$1
 shift
 export MONO_IOMAP=all
 # The stand-in for Windows' EXPLORER.EXE, which the folder menus start
 export PATH="$PWD/stubs/bin:$PATH"
 [ -n "${DISPLAY:-}" ] || run=(xvfb-run -a "${run[@]}")
 
-if [ "${run[-1]}" = "$out/SyncSAV.exe" ]; then
+if [ "$program" = syncsav ]; then
     # The update site's stand-in on a free port of this machine; the program's own address reaches
     # it through http_proxy, which Mono's WebClient honours.
     port=$(python3 -c 'import socket; s = socket.socket(); s.bind(("127.0.0.1", 0)); print(s.getsockname()[1])')

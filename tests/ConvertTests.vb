@@ -50,7 +50,7 @@ Public Class ConvertTests
     ''' <summary>Chooses the program folder with the form's button.</summary>
     Private Sub PickProgram(ByVal vvFolder As String)
         Dialogs.Enqueue(PickFolder(vvFolder))
-        CType(Ctl("BtnPg"), Button).PerformClick()
+        Press(m_Form, "BtnPg")
     End Sub
 
     ''' <summary>The steps under the OK button, which itself ends the process when they succeed.</summary>
@@ -112,7 +112,7 @@ Public Class ConvertTests
     <Fact>
     Public Sub PcNameButtonPutsTheHostName()
         Ui.Run(Sub()
-                   CType(Ctl("BtnPcNm"), Button).PerformClick()
+                   Press(m_Form, "BtnPcNm")
                    Assert.Equal(Net.Dns.GetHostName(), Ctl("TxUserNm").Text)
                End Sub)
     End Sub
@@ -164,7 +164,7 @@ Public Class ConvertTests
                    PickProgram(m_Prog)
                    Ctl("TxUserNm").Text = "PC2"
                    CType(Ctl("RbSub"), RadioButton).Checked = True
-                   CType(Ctl("BtnOK"), Button).PerformClick()
+                   Press(m_Form, "BtnOK")
                    Assert.Equal("1台目の変換が行われていません", Messages.Last())
                    Assert.False(File.Exists(Path.Combine(m_Sync, "data.db")))
                End Sub)
@@ -195,7 +195,7 @@ Public Class ConvertTests
                    PickProgram(m_Prog)
                    Messages.Clear()
                    Ctl("TxUserNm").Text = "PC1"
-                   CType(Ctl("BtnOK"), Button).PerformClick()
+                   Press(m_Form, "BtnOK")
                    Assert.Equal("データベース更新に失敗しました（ゲームM作成）", Messages.Last())
                    sogDataBase.CloseConnection()
                    Assert.True(File.Exists(Path.Combine(m_Sync, "data.db.bak")))

@@ -21,7 +21,7 @@ Module Program
                 Dim vvForm As New SyncSAVConvert.Form1()
                 AddHandler vvForm.Shown, Sub()
                                              Console.WriteLine("shown")
-                                             CType(Member(vvForm, "BtnCancel"), Button).PerformClick()
+                                             Press(vvForm, "BtnCancel")
                                          End Sub
                 Application.Run(vvForm)
             Case "main"

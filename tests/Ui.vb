@@ -88,20 +88,21 @@ Public Module Ui
     End Function
 
     Public Function GetField(ByVal vvObj As Object, ByVal vvName As String) As Object
-        Dim vvType As Type = vvObj.GetType()
-        Do Until vvType.GetField(vvName, Flags) IsNot Nothing
-            vvType = vvType.BaseType
-        Loop
-        Return vvType.GetField(vvName, Flags).GetValue(vvObj)
+        Return FindField(vvObj, vvName).GetValue(vvObj)
     End Function
 
     Public Sub SetField(ByVal vvObj As Object, ByVal vvName As String, ByVal vvValue As Object)
+        FindField(vvObj, vvName).SetValue(vvObj, vvValue)
+    End Sub
+
+    ''' <summary>A field of the object's class or of the nearest base class that declares it.</summary>
+    Private Function FindField(ByVal vvObj As Object, ByVal vvName As String) As FieldInfo
         Dim vvType As Type = vvObj.GetType()
         Do Until vvType.GetField(vvName, Flags) IsNot Nothing
             vvType = vvType.BaseType
         Loop
-        vvType.GetField(vvName, Flags).SetValue(vvObj, vvValue)
-    End Sub
+        Return vvType.GetField(vvName, Flags)
+    End Function
 
     ''' <summary>Calls a member of the program's own code, private ones included.</summary>
     Public Function CallMember(ByVal vvObj As Object, ByVal vvName As String, ParamArray vvArgs() As Object) As Object
