@@ -174,10 +174,11 @@ Public Class ConvertTests
     Public Sub LaterPcAddsOnlyItsUserAndPaths()
         Ui.Run(Sub()
                    PickProgram(m_Prog)
-                   Ctl("TxUserNm").Text = "PC1"
+                   ' Names typed with a trailing space are stored, and read back, trimmed.
+                   Ctl("TxUserNm").Text = "PC1 "
                    Assert.True(Convert(0), String.Join(",", Messages))
                    CType(Ctl("RbSub"), RadioButton).Checked = True
-                   Ctl("TxUserNm").Text = "PC2"
+                   Ctl("TxUserNm").Text = "PC2 "
                    Assert.True(Convert(1))
                    Assert.Equal({"1|PC1", "2|PC2"}, Query("SELECT id, name FROM users ORDER BY id"))
                    Assert.Equal(2, Query("SELECT * FROM games").Count)

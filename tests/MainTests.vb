@@ -142,6 +142,26 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub RenameMovesTheSyncFolderWithTheSaves()
+        Start()
+        Ui.Run(Sub()
+                   Dialogs.Enqueue(Sub(vvSetting As Object)
+                                       Member(vvSetting, "TextBox1").Text = "GameA2"
+                                       Press(vvSetting, "Button4")
+                                   End Sub)
+                   SelectRow("GameA")
+                   ClickMenu("修正ToolStripMenuItem")
+                   Assert.False(Directory.Exists(Path.Combine(m_Sync, "GameA")))
+                   Assert.Equal({"sync", "01:30:00", "2026/12/05 10:00:00"}, {Text(m_Sync, "GameA2", "SaveData", "s.dat"), SyncXml("GameA2").Element("PlayTime").Value, SyncXml("GameA2").Element("UpDate").Value})
+                   Assert.Contains("GameA2|BrandA|01時間30分|2026/12/05 10:00:00|2026/12/01 10:00:00", Rows())
+                   SelectRow("GameA2")
+                   Answers.Enqueue(DialogResult.Yes)
+                   ClickMenu("同期ローカルToolStripMenuItem")
+                   Assert.Equal({"sync", "sync1"}, {Text(m_Local, "SaveData", "s.dat"), Text(m_Local, "1.sav")})
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DeleteAndRefreshFollowGameXml()
         Start()
         Ui.Run(Sub()

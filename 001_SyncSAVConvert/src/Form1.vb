@@ -493,7 +493,7 @@ Public Class Form1
             vw_SqlStr = vw_SqlStr & vbCrLf & "            USER.id DESC LIMIT 1"
 
             params.Clear()
-            params.Add("@user_name", Me.TxUserNm.Text)              'ユーザー名
+            params.Add("@user_name", Trim(Me.TxUserNm.Text))        'ユーザー名
             '==== SQL発行 ====
 
             Using dr As SQLiteDataReader = sogDataBase.ExecuteReader(vw_SqlStr, params)

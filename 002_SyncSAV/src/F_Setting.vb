@@ -3,7 +3,8 @@ Imports System.IO
 ''' <summary>
 ''' Add/edit-game dialog. ShowDialog(False) adds a game at F_Main.GameList(pSEQ) and
 ''' ShowDialog(True) edits that entry; OK also makes sure the game's folder exists in the sync
-''' folder. F_Input, F_ESSearch and F_Process fill its boxes.
+''' folder, moving the old one when an edit renames the game. F_Input, F_ESSearch and F_Process
+''' fill its boxes.
 ''' </summary>
 Public Class F_Setting
 
@@ -132,6 +133,7 @@ Public Class F_Setting
     ' OK ボタンの処理
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim vvGame As F_Main.Game
+        Dim vvOldTitle As String = String.Empty
 
         Try
             ' 項目のチェック
@@ -140,6 +142,7 @@ Public Class F_Setting
             ' 修正時は登録済みのゲームを書き換え（UpDateはそのまま）
             If pEditMode Then
                 vvGame = F_Main.GameList(F_Main.pSEQ)
+                vvOldTitle = vvGame.Title
             Else
                 vvGame = New F_Main.Game
             End If
@@ -165,8 +168,13 @@ Public Class F_Setting
                 F_Main.GameList.Insert(F_Main.pSEQ, vvGame)
             End If
 
-            ' 同期フォルダにゲームのフォルダを作成
-            Directory.CreateDirectory(F_Main.SyncSAVConf.SyncFolder & "\" & vvGame.Title)
+            ' 同期フォルダにゲームのフォルダを作成（修正でタイトルが変わった時は元のフォルダを移動）
+            Dim vvOldFolder As String = F_Main.SyncSAVConf.SyncFolder & "\" & vvOldTitle
+            If pEditMode AndAlso vvOldTitle <> vvGame.Title AndAlso Directory.Exists(vvOldFolder) Then
+                Directory.Move(vvOldFolder, F_Main.SyncSAVConf.SyncFolder & "\" & vvGame.Title)
+            Else
+                Directory.CreateDirectory(F_Main.SyncSAVConf.SyncFolder & "\" & vvGame.Title)
+            End If
 
             Me.DialogResult = DialogResult.OK
             Me.Close()
