@@ -5,15 +5,19 @@ set -euo pipefail
 cd "$(dirname "$0")"
 
 need=""
-for pkg in mono-complete xvfb xauth libgdiplus fonts-ipafont-gothic gcc; do
+for pkg in mono-complete xvfb xauth libgdiplus fonts-ipafont-gothic gcc locales; do
     dpkg -s "$pkg" >/dev/null 2>&1 || need="$need $pkg"
 done
 command -v python3 >/dev/null || need="$need python3"
+sudo=""; [ "$(id -u)" -eq 0 ] || sudo=sudo
 if [ -n "$need" ]; then
-    sudo=""; [ "$(id -u)" -eq 0 ] || sudo=sudo
     $sudo apt-get update -qq </dev/null
     DEBIAN_FRONTEND=noninteractive $sudo apt-get install -y -qq $need </dev/null
 fi
+# The programs run in the Japanese culture (LANG=ja_JP.UTF-8). Mono takes its console's and
+# Encoding.Default's character set from the C library's locale: without it both are ASCII, and
+# every Japanese character that the programs read or write becomes "?".
+locale -a | grep -qx ja_JP.utf8 || $sudo localedef -i ja_JP -f UTF-8 ja_JP.UTF-8
 
 dotnet build tests/Tests.vbproj -nologo -v q
 out=002_SyncSAV/src/bin/Debug/net48
@@ -37,5 +41,5 @@ gcc -o stubs/game/game stubs/game/game.c
 if [ "${1:-}" = test ]; then
     packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
     cd tests/bin/Debug/net48
-    MONO_IOMAP=all xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" Tests.exe -noshadow </dev/null
+    LANG=ja_JP.UTF-8 MONO_IOMAP=all xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" Tests.exe -noshadow </dev/null
 fi

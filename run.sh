@@ -13,6 +13,8 @@ esac
 program=$1
 shift
 export MONO_IOMAP=all
+# The Japanese culture, as the programs' users run them: dates are written as 2026/12/16 0:23:47
+export LANG=ja_JP.UTF-8
 # The stand-in for Windows' EXPLORER.EXE, which the folder menus start
 export PATH="$PWD/stubs/bin:$PATH"
 [ -n "${DISPLAY:-}" ] || run=(xvfb-run -a "${run[@]}")

@@ -228,6 +228,8 @@ Public Class MainTests
                    Dim vvSync As XElement = SyncXml("GameA")
                    Assert.Equal({"2026/11/01 09:00:00", "01:30:00", "1.12"}, {"FirstPlay", "PlayTime", "SSVer"}.Select(Function(n) vvSync.Element(n).Value))
                    Assert.InRange(DateTime.Parse(vvSync.Element("UpDate").Value), Now.AddMinutes(-1), Now)
+                   ' The Japanese form, which other PCs parse and the list sorts as text
+                   Assert.Matches("^\d{4}/\d{2}/\d{2} \d{1,2}:\d{2}:\d{2}$", vvSync.Element("UpDate").Value)
                    Assert.Equal(vvSync.Element("UpDate").Value, SavedGame("GameA").Element("UpDate").Value)
                    File.WriteAllText(Path.Combine(m_Local, "1.sav"), "local2")
                    SelectRow("GameA")
