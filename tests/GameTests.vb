@@ -30,7 +30,10 @@ Public Class GameTests
                    ClickMenu("実行ToolStripMenuItem")
                    Assert.Equal("ゲーム実行中...", Status())
                End Sub)
-        Dim vvCwd As Process = Process.Start(New ProcessStartInfo("readlink", "/proc/" & Process.GetProcessesByName(m_Game).Single().Id & "/cwd") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        ' The game is held stopped, so it is still running whenever it is asked about; the test ends it.
+        Dim vvGame As Process = Process.GetProcessesByName(m_Game).Single()
+        Process.Start("kill", "-STOP " & vvGame.Id).WaitForExit()
+        Dim vvCwd As Process = Process.Start(New ProcessStartInfo("readlink", "/proc/" & vvGame.Id & "/cwd") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Assert.Equal(m_Local, vvCwd.StandardOutput.ReadToEnd().Trim())
         Assert.True(WaitFor(Function() Status() = "GameA：00時間00分"))
         Ui.Run(Sub()
@@ -46,6 +49,7 @@ Public Class GameTests
                    Assert.Equal(2, Messages.Where(Function(m) m.StartsWith("ゲームが実行中です")).Count())
                    Assert.True(m_Main.Visible)
                End Sub)
+        vvGame.Kill()
         Assert.True(WaitFor(Function() Status() = ""))
     End Sub
 

@@ -52,10 +52,33 @@ Public Module Ui
                                        vvTimer.Start()
                                        vvReady.Set()
                                        Application.Run()
+                                       m_Invoker.Dispose()
                                    End Sub) With {.IsBackground = True}
         vvThread.SetApartmentState(ApartmentState.STA)
         vvThread.Start()
         vvReady.WaitOne()
+        ' The runner unloads this domain after the last test. The forms and the UI thread end
+        ' first, as a program's do: left alive, the thread is aborted while it paints and the
+        ' forms' finalizers run during the unload, which then fails and the summary is lost.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                             m_Invoker.BeginInvoke(New Action(AddressOf EndForms))
+                                                             vvThread.Join(20000)
+                                                         End Sub
+    End Sub
+
+    ''' <summary>Disposes SyncSAV's default forms, shown or not, and the forms still open, then ends the UI thread.</summary>
+    Private Sub EndForms()
+        Try
+            Dim vvForms As Object = DefaultForms()
+            For Each vvProp As PropertyInfo In vvForms.GetType().GetProperties()
+                vvProp.SetValue(vvForms, Nothing)
+            Next
+            For Each vvForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                vvForm.Dispose()
+            Next
+        Finally
+            Application.ExitThread()
+        End Try
     End Sub
 
     Private Sub Tick(sender As Object, e As EventArgs)
@@ -128,8 +151,13 @@ Public Module Ui
 
     ''' <summary>The default instance of one of SyncSAV's forms (My.Forms).</summary>
     Public Function DefaultForm(ByVal vvName As String) As Object
-        Dim vvForms As Object = GetType(SyncSAV.F_Main).Assembly.GetType("SyncSAV.My.MyProject").GetProperty("Forms", Flags).GetValue(Nothing)
+        Dim vvForms As Object = DefaultForms()
         Return vvForms.GetType().GetProperty(vvName).GetValue(vvForms)
+    End Function
+
+    ''' <summary>SyncSAV's My.Forms of the calling thread.</summary>
+    Private Function DefaultForms() As Object
+        Return GetType(SyncSAV.F_Main).Assembly.GetType("SyncSAV.My.MyProject").GetProperty("Forms", Flags).GetValue(Nothing)
     End Function
 
     ''' <summary>Starts this assembly's Program in a process named Tests (see build.sh).</summary>
