@@ -169,11 +169,11 @@ Public Class F_Setting
             End If
 
             ' 同期フォルダにゲームのフォルダを作成（修正でタイトルが変わった時は元のフォルダを移動）
-            Dim vvOldFolder As String = F_Main.SyncSAVConf.SyncFolder & "\" & vvOldTitle
-            If pEditMode AndAlso vvOldTitle <> vvGame.Title AndAlso Directory.Exists(vvOldFolder) Then
-                Directory.Move(vvOldFolder, F_Main.SyncSAVConf.SyncFolder & "\" & vvGame.Title)
+            Dim vvSyncFolder As String = F_Main.SyncSAVConf.SyncFolder & "\"
+            If pEditMode AndAlso vvOldTitle <> vvGame.Title AndAlso Directory.Exists(vvSyncFolder & vvOldTitle) Then
+                Directory.Move(vvSyncFolder & vvOldTitle, vvSyncFolder & vvGame.Title)
             Else
-                Directory.CreateDirectory(F_Main.SyncSAVConf.SyncFolder & "\" & vvGame.Title)
+                Directory.CreateDirectory(vvSyncFolder & vvGame.Title)
             End If
 
             Me.DialogResult = DialogResult.OK
