@@ -137,6 +137,8 @@ Public Class ConvertTests
 
     <Fact>
     Public Sub FirstPcBuildsTheDatabaseAndRenamesTheFolders()
+        ' A second ordinary subfolder keeps its name; only one becomes SaveFolder.
+        Directory.CreateDirectory(Path.Combine(m_Sync, "GameA", "Old"))
         Ui.Run(Sub()
                    PickProgram(m_Prog)
                    Ctl("TxUserNm").Text = "PC1"
@@ -152,6 +154,7 @@ Public Class ConvertTests
                                 Query("SELECT path_idx, path, last_date, last_time FROM gameinfo WHERE user_id=1 AND game_id=" & vvIdA & " ORDER BY path_idx"))
                    Assert.Equal({"1|C:\b\b.exe"}, Query("SELECT path_idx, path FROM gameinfo WHERE game_id=" & vvIdB))
                    Assert.True(Directory.Exists(Path.Combine(m_Sync, vvIdA, "SaveFolder")))
+                   Assert.Equal(2, Directory.GetDirectories(Path.Combine(m_Sync, vvIdA)).Length)
                    Assert.True(Directory.Exists(Path.Combine(m_Sync, vvIdB, "work", "SaveFolder")))
                    Assert.True(Directory.Exists(Path.Combine(m_Sync, "Other")))
                    Assert.Empty(Directory.GetFiles(Path.Combine(m_Sync, vvIdA)))
@@ -203,6 +206,9 @@ Public Class ConvertTests
                    Assert.Empty(Query("SELECT name FROM sqlite_master"))
                    Assert.True(Directory.Exists(Path.Combine(m_Sync, "GameA", "SaveData")))
                    Assert.True(File.Exists(Path.Combine(m_Sync, "GameA", "SyncSAV.xml")))
+                   ' data.db.bak is taken now, so the next OK cannot move data.db aside, and says why.
+                   Press(m_Form, "BtnOK")
+                   Assert.Contains("data.db.bak", Messages.Last())
                End Sub)
     End Sub
 

@@ -247,7 +247,7 @@ Public Class Form1
                                 ' In first-PC mode any existing data.db becomes data.db.bak, so
                                 ' DataCreate starts from an empty file. RenameFile throws if
                                 ' data.db.bak already exists, and the outer Catch then ends the
-                                ' click.
+                                ' click with the error's message.
                                 My.Computer.FileSystem.RenameFile(Me.TxSync.Text & "\data.db", "data.db.bak")
                             End If
 
@@ -269,11 +269,13 @@ Public Class Form1
                     Select Case True
                         Case Me.RbMain.Checked
                             If Update_Data(enum更新モード._0_1台目) = False Then
+                                Call sogDataBase.CloseConnection()
                                 Exit Sub
                             End If
 
                         Case Me.RbSub.Checked
                             If Update_Data(enum更新モード._1_2台目以降) = False Then
+                                Call sogDataBase.CloseConnection()
                                 Exit Sub
                             End If
 
@@ -292,6 +294,7 @@ Public Class Form1
             End Select
 
         Catch ex As Exception
+            Call MessageBox.Show(ex.Message, c_ProjectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -918,18 +921,20 @@ Public Class Form1
                         Call SetFileData(enumKB._0_削除, vw_work1 & ".bak", "")
                     End If
 
+                    Dim vw_saved As Boolean = False
                     For Each vw_folder2 As String In IO.Directory.GetDirectories(vw_folder, "*", IO.SearchOption.TopDirectoryOnly)
                         vw_work2 = IO.Path.GetFileName(vw_folder2)
                         ' A subfolder named "onanism" is not renamed to SaveFolder itself. Its
-                        ' first subfolder becomes SaveFolder and it becomes work. Any other
-                        ' subfolder becomes SaveFolder directly.
+                        ' first subfolder becomes SaveFolder and it becomes work. The first other
+                        ' subfolder becomes SaveFolder directly; any further one keeps its name.
                         If vw_work2 = "onanism" Then
                             vw_work3 = IO.Directory.GetDirectories(vw_folder2, "*", IO.SearchOption.TopDirectoryOnly)
                             If vw_work3.Length > 0 AndAlso vw_work3(0) <> "" Then
                                 Call SetFileData(enumKB._1_リネーム, vw_work3(0), "SaveFolder")
                             End If
                             Call SetFileData(enumKB._1_リネーム, vw_folder2, "work")
-                        Else
+                        ElseIf vw_saved = False Then
+                            vw_saved = True
                             Call SetFileData(enumKB._1_リネーム, vw_folder2, "SaveFolder")
                         End If
                     Next
@@ -996,9 +1001,10 @@ Public Class Form1
                             Dim vw_wk2() As String = IO.Directory.GetDirectories(vw_work3(iRec1), "*", IO.SearchOption.TopDirectoryOnly)
                             For ii As Integer = 0 To UBound(vw_wk2)
                                 vw_work2 = IO.Path.GetFileName(vw_wk2(ii))
-                                ' Each subfolder is queued as SaveFolder before its parent is
+                                ' The first subfolder is queued as SaveFolder before its parent is
                                 ' queued as work, and that parent before the game folder.
                                 Call SetFileData(enumKB._1_リネーム, vw_wk2(ii), "SaveFolder")
+                                Exit For
                             Next
                             Call SetFileData(enumKB._1_リネーム, vw_work3(iRec1), "work")
                             Call SetFileData(enumKB._1_リネーム, vw_folder, vw_cnt.ToString)
@@ -1012,6 +1018,8 @@ Public Class Form1
             Return True
 
         Catch ex As Exception
+            'ファイルを閉じる
+            If sr3 IsNot Nothing Then sr3.Close()
             Return False
         End Try
 
@@ -1052,10 +1060,11 @@ Public Class Form1
 
                         Dim vw_bef As MemoryStream = New MemoryStream(GameList(iRec).Icon)
                         Dim vw_BmpData As Bitmap = New Bitmap(vw_bef)
-                        vw_bef.Close()
 
                         Dim Strm As MemoryStream = New MemoryStream()
                         vw_BmpData.Save(Strm, Imaging.ImageFormat.Png)
+                        ' The bitmap reads its stream until it is saved.
+                        vw_bef.Close()
                         Dim btmp() As Byte = Strm.GetBuffer
                         Strm.Close()
 
