@@ -79,12 +79,17 @@ Public Class UpdateTests
     Public Sub DatabaseUpdateBringsTheSitesNewerDatabase()
         Start()
         Ui.Run(Sub()
+                   ' A download that fails leaves the database in place.
+                   File.Move(Path.Combine(m_Files, "esdata.db"), m_Site & "/esdata.db")
+                   ClickMenu("データベースを更新ToolStripMenuItem")
+                   Assert.Equal(0, Games(m_App & "esdata.db"))
+                   File.Move(m_Site & "/esdata.db", Path.Combine(m_Files, "esdata.db"))
                    ClickMenu("データベースを更新ToolStripMenuItem")
                    Assert.Equal(5, Games(m_App & "esdata.db"))
                    ClickMenu("データベースを更新ToolStripMenuItem")
                    StopServer()
                    ClickMenu("データベースを更新ToolStripMenuItem")
-                   Assert.Equal({"データベースの更新が正常に完了しました", "最新のデータベースバージョンです", "データベースバージョンの確認に失敗しました"}, Messages)
+                   Assert.Equal({"データベースのダウンロードに失敗しました", "データベースの更新が正常に完了しました", "最新のデータベースバージョンです", "データベースバージョンの確認に失敗しました"}, Messages)
                End Sub)
     End Sub
 

@@ -27,11 +27,20 @@ Public Class F_Input
                 Dim filepath As String = folder1 + "\SyncSAV.xml"
                 If File.Exists(filepath) Then
                     ' A file without a byte order mark is read with the system default code page.
-                    sr = New StreamReader(filepath, System.Text.Encoding.Default)
-                    Dim ser As System.Xml.Serialization.XmlSerializer = New System.Xml.Serialization.XmlSerializer(GetType(F_Main.SyncSAV))
-                    ' The shared GameUpdate is overwritten for each folder, so afterwards it holds
-                    ' the last file read.
-                    F_Main.GameUpdate = CType(ser.Deserialize(sr), F_Main.SyncSAV)
+                    Try
+                        sr = New StreamReader(filepath, System.Text.Encoding.Default)
+                        Dim ser As System.Xml.Serialization.XmlSerializer = New System.Xml.Serialization.XmlSerializer(GetType(F_Main.SyncSAV))
+                        ' The shared GameUpdate is overwritten for each folder, so afterwards it holds
+                        ' the last file read.
+                        F_Main.GameUpdate = CType(ser.Deserialize(sr), F_Main.SyncSAV)
+                    Catch ex As Exception
+                        ' A file that cannot be read is reported and its folder skipped; the scan
+                        ' goes on with the next folder.
+                        If sr IsNot Nothing Then sr.Close()
+                        F_Main.MakeLog("Error501", ex.Message.ToString)
+                        MessageBox.Show(ex.Message.ToString, F_Main.pProjectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Continue For
+                    End Try
                     If sr IsNot Nothing Then sr.Close()
 
                     ' True means not registered; any game with the same title hides the folder.
@@ -61,7 +70,7 @@ Public Class F_Input
                 End If
             Next
         Catch ex As Exception
-            ' An error ends the scan; rows already added stay listed.
+            ' Any other error ends the scan; rows already added stay listed.
             Dim Errnum As String = "Error501"
             F_Main.MakeLog(Errnum, ex.Message.ToString)
             MessageBox.Show(ex.Message.ToString, F_Main.pProjectName, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -930,11 +930,12 @@ Public Class F_Main
                 '新バージョン
                 Try
                     Dim vvSQLiteDBPath As String = pAppPath & pSQLiteDB1
-                    '最新バージョンがある場合、ファイルを削除
+                    'ファイルを一時ファイルにダウンロードして保存（キャンセル時は失敗として扱う）
+                    My.Computer.Network.DownloadFile(pUrl & "update/" & pProjectName & "/" & pSQLiteDB1, vvSQLiteDBPath & ".tmp", _
+                                                     "", "", True, 60000, True, FileIO.UICancelOption.ThrowException)
+                    'ダウンロードが完了した場合、ファイルを差し替え
                     File.Delete(vvSQLiteDBPath)
-                    'ファイルをダウンロードして保存
-                    My.Computer.Network.DownloadFile(pUrl & "update/" & pProjectName & "/" & pSQLiteDB1, vvSQLiteDBPath, _
-                                                     "", "", True, 60000, True, FileIO.UICancelOption.DoNothing)
+                    File.Move(vvSQLiteDBPath & ".tmp", vvSQLiteDBPath)
                     MessageBox.Show("データベースの更新が正常に完了しました", _
                                     pProjectName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Catch ex As Exception
@@ -960,6 +961,7 @@ Public Class F_Main
     Private Sub ClearAll()
         Try
             ListView1.Items.Clear()
+            ImgList.Images.Clear()
             ToolStripStatusLabel1.Text = String.Empty
             ToolStripStatusLabel2.Text = String.Empty
             ToolStripStatusLabel3.Text = String.Empty
@@ -1244,6 +1246,14 @@ Public Class F_Main
 
                 Case 3
                     '自慰モード 開始時
+                    'セーブデータを置き換える前に、自慰セーブファイルがすべてあるか確認
+                    For vvCnt = 0 To 4
+                        If Trim(vvSaveFile(vvCnt)) <> "" AndAlso Not File.Exists(vvSyncFolder & "\onanism\" & vvSaveFileSico(vvCnt)) Then
+                            MessageBox.Show("自慰セーブがありません", _
+                                            pProjectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return False
+                        End If
+                    Next
                     'セーブデータフォルダの自慰セーブをゲームの場所に上書き
                     If Trim(vvSaveFolder) <> "" Then
                         If Not Directory.Exists(vvSyncFolder & "\onanism\" & vvSaveFolder2) Then
