@@ -1274,11 +1274,6 @@ Public Class F_Main
                     '自慰セーブファイルをゲームの場所に上書き
                     For vvCnt = 0 To 4
                         If Trim(vvSaveFile(vvCnt)) <> "" Then
-                            If Not File.Exists(vvSyncFolder & "\onanism\" & vvSaveFileSico(vvCnt)) Then
-                                MessageBox.Show("自慰セーブがありません", _
-                                                pProjectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Return False
-                            End If
                             '既存のセーブファイルをバックアップ
                             If File.Exists(vvSaveFile(vvCnt)) Then
                                 My.Computer.FileSystem.RenameFile(vvSaveFile(vvCnt), vvSaveFileSico(vvCnt) & ".bak")
