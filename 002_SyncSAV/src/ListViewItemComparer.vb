@@ -85,14 +85,11 @@ Public Class ListViewItemComparer
         Select Case _mode
             Case ComparerMode.String
                 result = [String].Compare(itemx.SubItems(_column).Text, itemy.SubItems(_column).Text)
-                Exit Select
             Case ComparerMode.Integer
                 ' Text that does not parse as a number or date throws out of the comparison.
                 result = Integer.Parse(itemx.SubItems(_column).Text).CompareTo(Integer.Parse(itemy.SubItems(_column).Text))
-                Exit Select
             Case ComparerMode.DateTime
                 result = DateTime.Compare(DateTime.Parse(itemx.SubItems(_column).Text), DateTime.Parse(itemy.SubItems(_column).Text))
-                Exit Select
         End Select
         ' Descending is the ascending result with its sign reversed.
         If _order = SortOrder.Descending Then result = -result
