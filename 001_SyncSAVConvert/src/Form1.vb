@@ -770,16 +770,14 @@ Public Class Form1
         Dim vw_time As Integer = CInt(Now.ToString("HHmmss"))
 
         Try
-            'EXEファイルに設定されたアイコン画像だったのかも知れない
+            'アイコンの初期値（このEXEファイルに設定されたアイコン画像）
             Dim Icon As System.Drawing.Image = System.Drawing.Icon.ExtractAssociatedIcon(System.AppDomain.CurrentDomain.BaseDirectory & "SyncSAVConvert.exe").ToBitmap
             Dim bmp As New System.Drawing.Bitmap(Icon)
 
             Dim bef As MemoryStream = New MemoryStream()
             bmp.Save(bef, Imaging.ImageFormat.Png)
-            Dim btmp() As Byte = bef.GetBuffer
+            vw_iconbuf = bef.GetBuffer
             bef.Close()
-
-            vw_iconbuf = btmp
 
             For Each vw_folder As String In IO.Directory.GetDirectories(Me.SyncSAVConf.SyncFolder, "*", IO.SearchOption.TopDirectoryOnly)
                 Dim vw_work1 As String
