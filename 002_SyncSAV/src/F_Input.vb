@@ -6,7 +6,7 @@ Imports SSLib
 ''' list; the chosen row fills the settings form's title, brand and ID boxes.
 ''' </summary>
 Public Class F_Input
-    Private Sub Form5_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub F_Input_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim sr As StreamReader = Nothing
         Dim exist As Boolean = False
         Try

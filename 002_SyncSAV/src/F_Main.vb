@@ -112,7 +112,7 @@ Public Class F_Main
     End Function
 
     ' Load イベント
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub F_Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Try
             '多重起動防止処理

@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class F_Process
     '2020.02.29
-    Private Sub Form5_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub F_Process_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Me.Text = "プロセスからゲーム追加"
             ' Clear() also removes the columns, so they are added again below and reloading does

@@ -6,7 +6,7 @@ Public Class F_Version
 
 
     ' フォームの表示
-    Private Sub Form3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub F_Version_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim LStr As String = ""
 
