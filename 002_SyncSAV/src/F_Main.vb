@@ -1006,9 +1006,9 @@ Public Class F_Main
 
     End Function
 
-#Region "■非同期処理（BackgroungWorker）"
+#Region "■非同期処理（BackgroundWorker）"
     ''' <summary>
-    ''' 非同期処理1（BackgroungWorker）
+    ''' 非同期処理1（BackgroundWorker）
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub bgWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) _
@@ -1024,7 +1024,7 @@ Public Class F_Main
     End Sub
 
     ''' <summary>
-    ''' 非同期処理2（BackgroungWorker）
+    ''' 非同期処理2（BackgroundWorker）
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub bgWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) _
