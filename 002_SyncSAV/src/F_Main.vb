@@ -1077,10 +1077,10 @@ Public Class F_Main
         Dim vvLocalFolder As String
         Dim vvSyncBak As String
         Dim vvSaveFolder As String
-        Dim vvSaveFolder2 As String
+        Dim vvSaveFolderName As String
 
         Dim vvSaveFile() As String = New String(4) {}
-        Dim vvSaveFileSico() As String = New String(4) {}
+        Dim vvSaveFileName() As String = New String(4) {}
 
         Try
             If Not pPlayNow Then
@@ -1130,7 +1130,7 @@ Public Class F_Main
             vvLocalFolder = pAppPath & "bak\local\" & GameList(pSEQ).Title
             vvSyncBak = pAppPath & "bak\sync\" & GameList(pSEQ).Title
             vvSaveFolder = GameList(pSEQ).SaveFolder
-            vvSaveFolder2 = Path.GetFileName(GameList(pSEQ).SaveFolder)
+            vvSaveFolderName = Path.GetFileName(GameList(pSEQ).SaveFolder)
 
             vvSaveFile(0) = GameList(pSEQ).SaveFile1
             vvSaveFile(1) = GameList(pSEQ).SaveFile2
@@ -1140,7 +1140,7 @@ Public Class F_Main
 
             'セーブファイル名を設定
             For vvCnt = 0 To 4
-                vvSaveFileSico(vvCnt) = Path.GetFileName(vvSaveFile(vvCnt))
+                vvSaveFileName(vvCnt) = Path.GetFileName(vvSaveFile(vvCnt))
             Next
 
             Select Case vvMode
@@ -1158,11 +1158,11 @@ Public Class F_Main
                     If Trim(vvSaveFolder) <> "" Then
                         If Directory.Exists(vvSaveFolder) Then
                             My.Computer.FileSystem.MoveDirectory(vvSaveFolder, vvLocalFolder & "\" & _
-                                                                    vvSaveFolder2, True)
+                                                                    vvSaveFolderName, True)
                         End If
 
                         '同期フォルダのセーブデータフォルダをゲームの場所へコピー
-                        My.Computer.FileSystem.CopyDirectory(vvSyncFolder & "\" & vvSaveFolder2, _
+                        My.Computer.FileSystem.CopyDirectory(vvSyncFolder & "\" & vvSaveFolderName, _
                                                              vvSaveFolder,
                                                              FileIO.UIOption.OnlyErrorDialogs, _
                                                              FileIO.UICancelOption.DoNothing)
@@ -1173,11 +1173,11 @@ Public Class F_Main
                         If Trim(vvSaveFile(vvCnt)) <> "" Then
                             If File.Exists(vvSaveFile(vvCnt)) Then
                                 My.Computer.FileSystem.MoveFile(vvSaveFile(vvCnt), vvLocalFolder & _
-                                                                "\" & vvSaveFileSico(vvCnt), True)
+                                                                "\" & vvSaveFileName(vvCnt), True)
                             End If
 
                             'セーブファイルを同期フォルダからゲームの場所へコピー
-                            My.Computer.FileSystem.CopyFile(vvSyncFolder & "\" & vvSaveFileSico(vvCnt), _
+                            My.Computer.FileSystem.CopyFile(vvSyncFolder & "\" & vvSaveFileName(vvCnt), _
                                                             vvSaveFile(vvCnt), True)
                         End If
                     Next
@@ -1204,30 +1204,30 @@ Public Class F_Main
                     End If
                     '同期フォルダのセーブデータフォルダをバックアップに移動
                     If Trim(vvSaveFolder) <> "" Then
-                        If Directory.Exists(vvSyncFolder & "\" & vvSaveFolder2) Then
+                        If Directory.Exists(vvSyncFolder & "\" & vvSaveFolderName) Then
                             'フォルダの移動
                             My.Computer.FileSystem.MoveDirectory(vvSyncFolder & "\" & _
-                                                                 vvSaveFolder2, vvSyncBak & "\" & _
-                                                                 vvSaveFolder2, True)
+                                                                 vvSaveFolderName, vvSyncBak & "\" & _
+                                                                 vvSaveFolderName, True)
                         End If
                         'セーブデータフォルダを同期フォルダにコピー
                         My.Computer.FileSystem.CopyDirectory(vvSaveFolder, vvSyncFolder & "\" & _
-                                                             vvSaveFolder2,
+                                                             vvSaveFolderName,
                                                              FileIO.UIOption.OnlyErrorDialogs, _
                                                              FileIO.UICancelOption.DoNothing)
                     End If
                     '同期フォルダのセーブファイルをバックアップに移動
                     For vvCnt = 0 To 4
                         If Trim(vvSaveFile(vvCnt)) <> "" Then
-                            If File.Exists(vvSyncFolder & "\" & vvSaveFileSico(vvCnt)) Then
+                            If File.Exists(vvSyncFolder & "\" & vvSaveFileName(vvCnt)) Then
                                 'ファイルの移動
-                                My.Computer.FileSystem.MoveFile(vvSyncFolder & "\" & vvSaveFileSico(vvCnt), _
-                                                                vvSyncBak & "\" & vvSaveFileSico(vvCnt), True)
+                                My.Computer.FileSystem.MoveFile(vvSyncFolder & "\" & vvSaveFileName(vvCnt), _
+                                                                vvSyncBak & "\" & vvSaveFileName(vvCnt), True)
                             End If
 
                             'セーブファイルを同期フォルダへコピー
                             My.Computer.FileSystem.CopyFile(vvSaveFile(vvCnt), vvSyncFolder & "\" & _
-                                                            vvSaveFileSico(vvCnt), True)
+                                                            vvSaveFileName(vvCnt), True)
                         End If
                     Next
                     'アップデート日を現在日時に更新
@@ -1248,7 +1248,7 @@ Public Class F_Main
                     '自慰モード 開始時
                     'セーブデータを置き換える前に、自慰セーブファイルがすべてあるか確認
                     For vvCnt = 0 To 4
-                        If Trim(vvSaveFile(vvCnt)) <> "" AndAlso Not File.Exists(vvSyncFolder & "\onanism\" & vvSaveFileSico(vvCnt)) Then
+                        If Trim(vvSaveFile(vvCnt)) <> "" AndAlso Not File.Exists(vvSyncFolder & "\onanism\" & vvSaveFileName(vvCnt)) Then
                             MessageBox.Show("自慰セーブがありません", _
                                             pProjectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Return False
@@ -1256,18 +1256,18 @@ Public Class F_Main
                     Next
                     'セーブデータフォルダの自慰セーブをゲームの場所に上書き
                     If Trim(vvSaveFolder) <> "" Then
-                        If Not Directory.Exists(vvSyncFolder & "\onanism\" & vvSaveFolder2) Then
+                        If Not Directory.Exists(vvSyncFolder & "\onanism\" & vvSaveFolderName) Then
                             MessageBox.Show("自慰セーブがありません", _
                                             pProjectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Return False
                         End If
                         'フォルダをリネーム
                         If Directory.Exists(vvSaveFolder) Then
-                            My.Computer.FileSystem.RenameDirectory(vvSaveFolder, vvSaveFolder2 & "_bak")
+                            My.Computer.FileSystem.RenameDirectory(vvSaveFolder, vvSaveFolderName & "_bak")
                         End If
 
                         'ゲームの場所に自慰セーブデータフォルダをコピー
-                        My.Computer.FileSystem.CopyDirectory(vvSyncFolder & "\onanism\" & vvSaveFolder2, vvSaveFolder,
+                        My.Computer.FileSystem.CopyDirectory(vvSyncFolder & "\onanism\" & vvSaveFolderName, vvSaveFolder,
                                                              FileIO.UIOption.OnlyErrorDialogs, _
                                                              FileIO.UICancelOption.DoNothing)
                     End If
@@ -1276,9 +1276,9 @@ Public Class F_Main
                         If Trim(vvSaveFile(vvCnt)) <> "" Then
                             '既存のセーブファイルをバックアップ
                             If File.Exists(vvSaveFile(vvCnt)) Then
-                                My.Computer.FileSystem.RenameFile(vvSaveFile(vvCnt), vvSaveFileSico(vvCnt) & ".bak")
+                                My.Computer.FileSystem.RenameFile(vvSaveFile(vvCnt), vvSaveFileName(vvCnt) & ".bak")
                             End If
-                            My.Computer.FileSystem.CopyFile(vvSyncFolder & "\onanism\" & vvSaveFileSico(vvCnt), vvSaveFile(vvCnt), True)
+                            My.Computer.FileSystem.CopyFile(vvSyncFolder & "\onanism\" & vvSaveFileName(vvCnt), vvSaveFile(vvCnt), True)
                         End If
                     Next
 
@@ -1291,7 +1291,7 @@ Public Class F_Main
                                                                    FileIO.UIOption.OnlyErrorDialogs, _
                                                                    FileIO.RecycleOption.DeletePermanently, _
                                                                    FileIO.UICancelOption.DoNothing)
-                            My.Computer.FileSystem.RenameDirectory(vvSaveFolder & "_bak", vvSaveFolder2)
+                            My.Computer.FileSystem.RenameDirectory(vvSaveFolder & "_bak", vvSaveFolderName)
                         End If
                     End If
 
@@ -1303,7 +1303,7 @@ Public Class F_Main
                                                                   FileIO.UIOption.OnlyErrorDialogs, _
                                                                   FileIO.RecycleOption.DeletePermanently, _
                                                                   FileIO.UICancelOption.DoNothing)
-                                My.Computer.FileSystem.RenameFile(vvSaveFile(vvCnt) & ".bak", vvSaveFileSico(vvCnt))
+                                My.Computer.FileSystem.RenameFile(vvSaveFile(vvCnt) & ".bak", vvSaveFileName(vvCnt))
                             End If
                         End If
                     Next
@@ -1312,27 +1312,27 @@ Public Class F_Main
                     '自慰セーブを更新
                     'ゲームの場所のセーブデータフォルダを自慰セーブとして同期フォルダに保存
                     If Trim(vvSaveFolder) <> "" Then
-                        If Directory.Exists(vvSyncFolder & "\onanism\" & vvSaveFolder2) Then
-                            My.Computer.FileSystem.DeleteDirectory(vvSyncFolder & "\onanism\" & vvSaveFolder2, _
+                        If Directory.Exists(vvSyncFolder & "\onanism\" & vvSaveFolderName) Then
+                            My.Computer.FileSystem.DeleteDirectory(vvSyncFolder & "\onanism\" & vvSaveFolderName, _
                                                                    FileIO.UIOption.OnlyErrorDialogs, _
                                                                    FileIO.RecycleOption.DeletePermanently, _
                                                                    FileIO.UICancelOption.DoNothing)
                         End If
                         'セーブデータフォルダを自慰セーブとしてコピー
-                        My.Computer.FileSystem.CopyDirectory(vvSaveFolder, vvSyncFolder & "\onanism\" & vvSaveFolder2, _
+                        My.Computer.FileSystem.CopyDirectory(vvSaveFolder, vvSyncFolder & "\onanism\" & vvSaveFolderName, _
                                                              FileIO.UIOption.OnlyErrorDialogs, _
                                                              FileIO.UICancelOption.DoNothing)
                     End If
                     'セーブファイルを自慰セーブとして同期フォルダに保存
                     For vvCnt = 0 To 4
                         If Trim(vvSaveFile(vvCnt)) <> "" Then
-                            If File.Exists(vvSyncFolder & "\onanism\" & vvSaveFileSico(vvCnt)) Then
-                                My.Computer.FileSystem.DeleteFile(vvSyncFolder & "\onanism\" & vvSaveFileSico(vvCnt), _
+                            If File.Exists(vvSyncFolder & "\onanism\" & vvSaveFileName(vvCnt)) Then
+                                My.Computer.FileSystem.DeleteFile(vvSyncFolder & "\onanism\" & vvSaveFileName(vvCnt), _
                                                                   FileIO.UIOption.OnlyErrorDialogs, _
                                                                   FileIO.RecycleOption.DeletePermanently, _
                                                                   FileIO.UICancelOption.DoNothing)
                             End If
-                            My.Computer.FileSystem.CopyFile(vvSaveFile(vvCnt), vvSyncFolder & "\onanism\" & vvSaveFileSico(vvCnt), True)
+                            My.Computer.FileSystem.CopyFile(vvSaveFile(vvCnt), vvSyncFolder & "\onanism\" & vvSaveFileName(vvCnt), True)
                         End If
                     Next
 
@@ -1689,8 +1689,8 @@ Public Class F_Main
         Dim vvXMLstrm2 As StreamReader = Nothing
         Dim vvMax As Integer
         Dim vvDtStr1 As String
-        Dim vvDtStr2 As DateTime
-        Dim vvDtStr3 As DateTime
+        Dim vvSyncDt As DateTime
+        Dim vvLocalDt As DateTime
         Dim vvDtColor1 As Color
         Dim vvDtColor2 As Color
         Dim vvTmpStr As String
@@ -1802,10 +1802,10 @@ Public Class F_Main
 
                             If GameUpdate.UpDate <> "" Then
                                 vvDtStr1 = GameUpdate.UpDate
-                                vvDtStr2 = DateTime.Parse(GameUpdate.UpDate)
+                                vvSyncDt = DateTime.Parse(GameUpdate.UpDate)
                             Else
                                 vvDtStr1 = "なし"
-                                vvDtStr2 = Nothing
+                                vvSyncDt = Nothing
                             End If
                         Else
                             pPlayTime(i) = ""
@@ -1813,19 +1813,19 @@ Public Class F_Main
                             pFirstPlay(i) = ""
                             pSSVer(i) = Nothing
                             vvDtStr1 = "なし"
-                            vvDtStr2 = Nothing
+                            vvSyncDt = Nothing
                         End If
 
                         If GameList(i).UpDate <> "" Then
-                            vvDtStr3 = DateTime.Parse(GameList(i).UpDate.ToString)
+                            vvLocalDt = DateTime.Parse(GameList(i).UpDate.ToString)
                         Else
-                            vvDtStr3 = Nothing
+                            vvLocalDt = Nothing
                         End If
 
-                        If DateTime.Compare(vvDtStr2, vvDtStr3) > 0 Then
+                        If DateTime.Compare(vvSyncDt, vvLocalDt) > 0 Then
                             vvDtColor1 = Color.Red
                             vvDtColor2 = Color.Black
-                        ElseIf DateTime.Compare(vvDtStr2, vvDtStr3) < 0 Then
+                        ElseIf DateTime.Compare(vvSyncDt, vvLocalDt) < 0 Then
                             vvDtColor1 = Color.Black
                             vvDtColor2 = Color.Red
                         Else

@@ -23,19 +23,19 @@ Public Class F_Process
             Dim tmpEXE As String
             Dim tmpList As System.Diagnostics.Process()
             tmpList = System.Diagnostics.Process.GetProcesses()
-            For Each tmp001 As Process In tmpList
+            For Each tmpProc As Process In tmpList
                 tmpPID = String.Empty
                 tmpTitle = String.Empty
                 tmpEXE = String.Empty
-                tmpPID = tmp001.Id
-                tmpTitle = tmp001.MainWindowTitle
+                tmpPID = tmpProc.Id
+                tmpTitle = tmpProc.MainWindowTitle
                 ' Only processes with a main window title are listed, and MainModule is not read
                 ' for the rest.
                 If tmpTitle <> "" Then
                     Try
                         ' MainModule can throw for a process this one may not inspect. The error
                         ' is ignored, so tmpEXE stays empty and the row is skipped.
-                        tmpEXE = tmp001.MainModule.FileName
+                        tmpEXE = tmpProc.MainModule.FileName
                     Catch ex As Exception
                     End Try
                     If tmpTitle <> "" And tmpEXE <> "" Then
